@@ -20,6 +20,7 @@ Namespace C1.Win.C1FlexGrid
     End Enum
 
     Public Class HitTestInfo
+        Public Property Row As Integer
         Public Property Column As Integer
         Public Property Type As HitTestTypeEnum
     End Class
@@ -229,7 +230,7 @@ Namespace C1.Win.C1FlexGrid
         ' Shows the fixed rows and each data row that every column's filter lets through.
         Friend Sub ApplyFilters()
             shownRows.Clear()
-            For row As Integer = 0 To Rows.Count - 1
+            For Each row As Integer In Enumerable.Range(0, Rows.Count)
                 If row < Rows.Fixed OrElse Cols.TrueForAll(Function(column) column.Shows(row)) Then shownRows.Add(row)
             Next
             AutoScrollMinSize = New Size(Cols.Count * colWidth, shownRows.Count * Rows.DefaultSize)
@@ -239,8 +240,9 @@ Namespace C1.Win.C1FlexGrid
         Public Function HitTest(point As Point) As HitTestInfo
             Dim p As Point = point - New Size(AutoScrollPosition)
             Dim col As Integer = p.X \ colWidth
-            Dim hit As New HitTestInfo With {.Column = If(col < Cols.Count, col, -1)}
-            If hit.Column >= 0 AndAlso p.Y < shownRows.Count * Rows.DefaultSize Then hit.Type = HitTestTypeEnum.Cell
+            Dim n As Integer = p.Y \ Rows.DefaultSize
+            Dim hit As New HitTestInfo With {.Column = If(col < Cols.Count, col, -1), .Row = If(n < shownRows.Count, shownRows(n), -1)}
+            If hit.Column >= 0 AndAlso hit.Row >= 0 Then hit.Type = HitTestTypeEnum.Cell
             If AllowFiltering AndAlso hit.Column >= fixedCols AndAlso p.Y < Rows.DefaultSize AndAlso p.X >= (col + 1) * colWidth - Rows.DefaultSize Then
                 hit.Type = HitTestTypeEnum.Filter
             End If
