@@ -255,7 +255,7 @@ Namespace C1.Win.C1FlexGrid
             If hit.Type = HitTestTypeEnum.Filter Then
                 If editorForm IsNot Nothing AndAlso Not editorForm.IsDisposed Then editorForm.Close()
                 editorForm = New FilterEditorForm(Cols(hit.Column))
-                editorForm.Location = PointToScreen(New Point(hit.Column * colWidth + AutoScrollPosition.X, Rows.DefaultSize))
+                editorForm.Location = PointToScreen(New Point(hit.Column * colWidth, Rows.DefaultSize) + New Size(AutoScrollPosition))
                 editorForm.Show(FindForm())
             End If
             MyBase.OnMouseClick(e)
