@@ -32,22 +32,22 @@ Public Class Form1
         'Get an instance of C1FilterEditor
         editor = C1FlexGrid1.Cols(1).Filter.GetEditor()
 
-        'Resize the Filter Window of C1FlexGrid
+        'Replace the Filter Editor of C1FlexGrid
         AddHandler C1FlexGrid1.MouseClick, AddressOf C1FlexGrid1_MouseClick
 
     End Sub
-    'Resize the filter window of C1FlexGrid(Called when the cursor lcks on the C1FlexGrid
+    'Replace the filter editor of C1FlexGrid(Called when the cursor clicks on the C1FlexGrid
     Private Sub C1FlexGrid1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
 
         'Get the mouseclick location and the column clicked
         Dim hitTest As HitTestInfo = C1FlexGrid1.HitTest(e.Location)
         If (hitTest.Column = 2 AndAlso hitTest.Type = HitTestTypeEnum.Filter) Then
-            Call ResizeFilterWindow()
+            Call ReplaceFilterEditor()
         End If
 
     End Sub
-    'Resize the filter window when the filter window replaces the C1FlexGrid
-    Private Sub ResizeFilterWindow()
+    'Replace the editor of the filter window with a C1List of the icons when the filter window opens
+    Private Sub ReplaceFilterEditor()
 
         Dim frm As Form
 
