@@ -126,7 +126,6 @@ Public Class Form1
                 values.Add(c1list1.Columns(0).CellValue(pos))
             Next
             'Set the value filter for the column
-            column = C1FlexGrid1.Cols(2)
             Dim vFilter As New ValueFilter()
             vFilter.ShowValues = values.ToArray()
             column.Filter = vFilter
